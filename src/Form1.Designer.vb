@@ -31,7 +31,6 @@ Partial Class Form1
         Me.ClientSize = New System.Drawing.Size(115, 0)
         Me.Name = "Form1"
         Me.Text = "Install Printer"
-        Me.WindowState = System.Windows.Forms.FormWindowState.Minimized
         Me.ResumeLayout(False)
 
     End Sub
