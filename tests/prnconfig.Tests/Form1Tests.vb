@@ -8,13 +8,9 @@ Public Class Form1Tests
 
     ' Mono keeps HKEY_LOCAL_MACHINE under <store>\LocalMachine, one folder a key (in lower case)
     ' with the key's values in values.xml.
-    Private Shared Function StoredValue(store As String, key As String, name As String) As XElement
-        Dim folder As String = Path.Combine({store, "LocalMachine"}.Concat((ServiceOPOS & key).ToLowerInvariant().Split("\"c)).ToArray())
-        Return XDocument.Load(Path.Combine(folder, "values.xml")).Root.Elements("value").Single(Function(v) v.Attribute("name").Value = name)
-    End Function
-
     Private Shared Sub AssertStored(store As String, key As String, name As String, type As String, value As String)
-        Dim stored As XElement = StoredValue(store, key, name)
+        Dim folder As String = Path.Combine({store, "LocalMachine"}.Concat((ServiceOPOS & key).ToLowerInvariant().Split("\"c)).ToArray())
+        Dim stored As XElement = XDocument.Load(Path.Combine(folder, "values.xml")).Root.Elements("value").Single(Function(v) v.Attribute("name").Value = name)
         Assert.Equal(type, stored.Attribute("type").Value)
         Assert.Equal(value, stored.Value)
     End Sub
